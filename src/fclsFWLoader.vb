@@ -243,12 +243,10 @@ Public Class fclsFWLoader
 
         If rdUSB.Checked Then
             INISetting = GetINISetting("PIC18FBOOT", "usbbaudrate")
-            ' CInt throws on empty or non-numeric text, so both baud rate keys must hold a number.
-            ' The later reads go through Val, which returns 0 for such text instead.
-            PicBootS.BitRate = CInt(INISetting)
+            PicBootS.BitRate = CInt(Val(INISetting))
         Else
             INISetting = GetINISetting("PIC18FBOOT", "rs232baudrate")
-            PicBootS.BitRate = CInt(INISetting)
+            PicBootS.BitRate = CInt(Val(INISetting))
         End If
 
         INISetting = GetINISetting("PIC18FBOOT", "errorlog")
@@ -531,6 +529,10 @@ DisconnectDevice:
             btnStep4Retry.Show()
             btnStep3Next.Enabled = False
             btnStep3Back.Enabled = False
+        Else
+            lblStep4FinishedStatus.Text = "Update completed successfully. Click Exit to close the update wizard. A log file has been saved to the desktop."
+            chkStep4ResetDev.Checked = True
+            chkStep4ResetDev.Show()
         End If
 
         ' Automatically display the log file once the update has finished or failed
@@ -661,7 +663,7 @@ GetInfo:
         Try
             ' Only a WebException is offered a retry. The GoTo repeats the request until the user
             ' chooses Cancel.
-            FirmwareInfo = XmlReader.Create("https://www.vendor-firmware.example/firmware/firmware.xml", XmlReaderSettings1)
+            FirmwareInfo = XmlReader.Create(GetINISetting("PIC18FBOOT", "updateurl"), XmlReaderSettings1)
         Catch ex As System.Net.WebException
             If MsgBox("Unable to open information file. Check that you have an active internet connection then retry.", MsgBoxStyle.RetryCancel + MsgBoxStyle.Critical, "Update Check") = MsgBoxResult.Cancel Then
                 GoTo EndCheckUpdate

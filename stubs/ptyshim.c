@@ -1,0 +1,34 @@
+/*
+ * Stand-in for serial hardware: an LD_PRELOAD library that lets Mono's SerialPort open a
+ * pseudo-terminal. A pty refuses the modem line requests (TIOCMGET, TIOCMSET, TIOCMBIS,
+ * TIOCMBIC) with ENOTTY, and SerialPort.Open fails on that; here they succeed instead.
+ * Build: gcc -shared -fPIC -o ptyshim.so ptyshim.c -ldl
+ */
+#define _GNU_SOURCE
+#include <dlfcn.h>
+#include <errno.h>
+#include <stdarg.h>
+#include <sys/ioctl.h>
+
+int ioctl(int fd, unsigned long request, ...)
+{
+    static int (*real_ioctl)(int, unsigned long, void *);
+    va_list args;
+    void *arg;
+    int result;
+
+    va_start(args, request);
+    arg = va_arg(args, void *);
+    va_end(args);
+    if (!real_ioctl)
+        real_ioctl = (int (*)(int, unsigned long, void *))dlsym(RTLD_NEXT, "ioctl");
+
+    result = real_ioctl(fd, request, arg);
+    if (result < 0 && errno == ENOTTY &&
+        (request == TIOCMGET || request == TIOCMSET || request == TIOCMBIS || request == TIOCMBIC)) {
+        if (request == TIOCMGET)
+            *(int *)arg = 0;
+        return 0;
+    }
+    return result;
+}
