@@ -62,7 +62,7 @@ Public Module modDevice
                 Port.Write(Frame.ToArray(), 0, Frame.Count)
                 Dim Answer() As Byte = ReceivePacket()
                 If Answer IsNot Nothing Then Return Answer
-            Catch ex As TimeoutException
+            Catch
             End Try
         Next
 
