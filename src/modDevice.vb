@@ -45,12 +45,8 @@ Public Module modDevice
     ''' </summary>
     Private Function SendGetPacket(ByVal Data() As Byte) As Byte()
         Dim Frame As New List(Of Byte) From {STX, STX}
-        Dim Sum As Integer = 0
 
-        For Each B As Byte In Data
-            Sum += B
-        Next
-        For Each B As Byte In Data.Concat({CByte((256 - Sum Mod 256) Mod 256)})
+        For Each B As Byte In Data.Concat({CByte((256 - Data.Sum(Function(D) CInt(D)) Mod 256) Mod 256)})
             If B = STX OrElse B = ETX OrElse B = DLE Then Frame.Add(DLE)
             Frame.Add(B)
         Next
@@ -91,11 +87,7 @@ Public Module modDevice
             End If
         Loop
 
-        Dim Sum As Integer = 0
-        For Each D As Byte In Data
-            Sum += D
-        Next
-        If Data.Count < 2 OrElse Sum Mod 256 <> 0 Then Return Nothing
+        If Data.Count < 2 OrElse Data.Sum(Function(D) CInt(D)) Mod 256 <> 0 Then Return Nothing
 
         Data.RemoveAt(Data.Count - 1)
         Return Data.ToArray()
