@@ -658,12 +658,14 @@ DisconnectDevice:
         ' Create the reader
         Dim FirmwareInfo As XmlReader
         Dim FWInfo As String = ""
+        Dim UpdateURL As String = GetINISetting("PIC18FBOOT", "updateurl")
+        If UpdateURL = "" Then UpdateURL = "https://www.vendor-firmware.example/firmware/firmware.xml"
 
 GetInfo:
         Try
             ' Only a WebException is offered a retry. The GoTo repeats the request until the user
             ' chooses Cancel.
-            FirmwareInfo = XmlReader.Create(GetINISetting("PIC18FBOOT", "updateurl"), XmlReaderSettings1)
+            FirmwareInfo = XmlReader.Create(UpdateURL, XmlReaderSettings1)
         Catch ex As System.Net.WebException
             If MsgBox("Unable to open information file. Check that you have an active internet connection then retry.", MsgBoxStyle.RetryCancel + MsgBoxStyle.Critical, "Update Check") = MsgBoxResult.Cancel Then
                 GoTo EndCheckUpdate

@@ -58,6 +58,12 @@ Public Class FormTests
         Assert.Equal(2, Texts.Count)
         Assert.All(Texts, Sub(Text) Assert.StartsWith("Unable to open information file", Text))
         Assert.True(Form.btnCheckUpdate.Enabled)
+
+        ' Without a settings file the check asks the vendor's address, which this machine can't reach
+        WithIni(Function(Text) Nothing,
+                Sub() Texts = AnswerMessageBoxes({"Cancel"}, AddressOf Form.btnCheckUpdate.PerformClick))
+        Assert.StartsWith("Unable to open information file", Texts.Single())
+        Assert.True(Form.Visible AndAlso Form.btnCheckUpdate.Enabled)
         Form.Close()
     End Sub
 
