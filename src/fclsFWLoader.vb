@@ -17,6 +17,7 @@ Public Class fclsFWLoader
     Private Const STATUS_UNABLE_TO_OPEN_PORT As String = "Unable to open port"
     Private Const STATUS_FINDING_DEVICE As String = "Port opened, connecting to device"
     Private Const STATUS_NO_DEVICE As String = "Device not found"
+    Private Const STATUS_UNKNOWN_DEVICE As String = "Unknown device ID "
     Private Const STATUS_ERASING As String = "Erasing device..."
     Private Const STATUS_ERASE_FAIL As String = "Erase failed"
     Private Const STATUS_ERASE_FINISHED As String = "Erase completed successfully"
@@ -45,6 +46,7 @@ Public Class fclsFWLoader
         ' If a write is in progress, do not allow the user to exit
         If WriteInProgress Then
             e.Cancel = True
+            Return
         Else
             ' Disconnect from the device 
             ' - no point in trying to handle errors at this point; just get out!
@@ -330,6 +332,10 @@ Public Class fclsFWLoader
         ' below reads from that section.
         INISetting2 = GetINISetting("DEVICELIST", PicBootS.DeviceCode)
         PicBootS.DeviceName = INISetting2
+        If PicBootS.DeviceName = "" Then
+            Step3Error(STATUS_UNKNOWN_DEVICE & PicBootS.DeviceCode)
+            GoTo DisconnectDevice
+        End If
 
         DevVer = ReadVersion()
         If DevVer.NoAppFirmware Then
@@ -419,6 +425,7 @@ Public Class fclsFWLoader
 
         Select Case Status
             Case -100    ' User has clicked on the Abort button	
+                GoTo DisconnectDevice
 
             Case 1       ' Erase complete
                 Step3Msg(STATUS_ERASE_FINISHED, Color.Green)
@@ -447,6 +454,7 @@ Public Class fclsFWLoader
                 Step3Msg(STATUS_WRITE_COMPLETE, Color.Green)
 
             Case -100    ' User has clicked on the Abort button	
+                GoTo DisconnectDevice
 
             Case Else   ' Any other value
                 Step3Error(STATUS_WRITE_FAIL)
@@ -694,6 +702,8 @@ GetInfo:
         Catch ex As System.Xml.XmlException
             MsgBox("Error reading information file.", MsgBoxStyle.Critical, "Update Check")
             GoTo EndCheckUpdate
+        Finally
+            FirmwareInfo.Close()
         End Try
 
         FWInfo += vbLf & "Would you like to request that the latest version be e-mailed to you?" & vbCrLf

@@ -28,19 +28,22 @@ Public Class FormTests
     End Sub
 
     <Fact>
-    Public Sub MissingSettingsFileStopsTheUpdateWithItsStatus()
-        WithIni(Function(Text) Nothing,
-            Sub()
-                Dim Form As fclsFWLoader = OpenStep2()
-                RunUpdate(Form, DevicePort, UpdateFile)
-                Assert.Equal("Configuration file not found", Form.lblStep3Errors.Text)
-                Assert.Equal(Color.Red, Form.lblStep3Errors.ForeColor)
-                Assert.True(Form.btnStep3Next.Enabled)
+    Public Sub MissingSettingsFileOrUnknownDeviceStopsTheUpdateWithItsStatus()
+        Dim Form As fclsFWLoader = OpenStep2()
+        WithIni(Function(Text) Nothing, Sub() RunUpdate(Form, DevicePort, UpdateFile))
+        Assert.Equal("Configuration file not found", Form.lblStep3Errors.Text)
+        Assert.Equal(Color.Red, Form.lblStep3Errors.ForeColor)
+        Assert.True(Form.btnStep3Next.Enabled)
 
-                Form.btnStep3Back.PerformClick()
-                Assert.True(Form.pnlStep2.Visible)
-                Form.Close()
-            End Sub)
+        Form.btnStep3Back.PerformClick()
+        Assert.True(Form.pnlStep2.Visible)
+
+        ' A device whose code DEVICELIST doesn't list
+        WithIni(Function(Text) Text.Replace("33=", "34="), Sub() RunUpdate(Form, DevicePort, UpdateFile))
+        Assert.Equal("Unknown device ID 33", Form.lblStep3Errors.Text)
+        Assert.True(Form.btnStep3Next.Enabled)
+        Assert.Equal("Port closed", Messages(Form).Last())
+        Form.Close()
     End Sub
 
     <Fact>
@@ -82,6 +85,13 @@ Public Class FormTests
         Assert.Equal(Color.Green, Form.lblStep3Errors.ForeColor)
         Assert.Equal(Form.prgStep3WriteProgress.Maximum, Form.prgStep3WriteProgress.Value)
         Assert.Contains("Write completed successfully", Messages(Form))
+
+        ' Closing the window while a write runs is refused and keeps the update's temp files
+        Form.WriteInProgress = True
+        Form.chkStep4ViewLog.Checked = False
+        Form.Close()
+        Assert.True(File.Exists(My.Computer.FileSystem.SpecialDirectories.Temp & "\PMData.tmp"))
+        Form.WriteInProgress = False
 
         Form.btnStep3Next.PerformClick()
         Assert.StartsWith("Update completed successfully", Form.lblStep4FinishedStatus.Text)
