@@ -629,7 +629,7 @@ DisconnectDevice:
         PicBootS.CommPort = cboComPort.SelectedItem.ToString
     End Sub
 
-    Private Sub btnStep1Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStep1Exit.Click, btnStep2Exit.Click, btnStep2Exit.Click
+    Private Sub btnStep1Exit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnStep1Exit.Click, btnStep2Exit.Click
         ' Allow the user to cancel out of updating
         ' Exit the program
         Me.Close()
