@@ -327,11 +327,9 @@ Public Class fclsFWLoader
         Dim DevDetailedString As String
 
         ' Load the relevant device attributes from the DEVICELIST part of the ini file
-        Dim INISetting2 As String
         ' DEVICELIST maps the code read from the device to a section name. Every per-device lookup
         ' below reads from that section.
-        INISetting2 = GetINISetting("DEVICELIST", PicBootS.DeviceCode)
-        PicBootS.DeviceName = INISetting2
+        PicBootS.DeviceName = GetINISetting("DEVICELIST", PicBootS.DeviceCode)
         If PicBootS.DeviceName = "" Then
             Step3Error(STATUS_UNKNOWN_DEVICE & PicBootS.DeviceCode)
             GoTo DisconnectDevice
