@@ -650,16 +650,16 @@ DisconnectDevice:
         btnCheckUpdate.Text = "Please wait..."
         btnCheckUpdate.Enabled = False
 
-        Dim xmlSettings As New XmlUrlResolver
+        Dim UrlResolver As New XmlUrlResolver
         ' The resolver fetches the URL using the logged-on user's credentials.
-        xmlSettings.Credentials = CredentialCache.DefaultCredentials
+        UrlResolver.Credentials = CredentialCache.DefaultCredentials
 
         ' Initialize XmlReaderSettings Class
-        Dim XmlReaderSettings1 As New XmlReaderSettings()
-        XmlReaderSettings1.XmlResolver = xmlSettings
+        Dim ReaderSettings As New XmlReaderSettings()
+        ReaderSettings.XmlResolver = UrlResolver
         ' Closing the reader also closes the underlying network stream.
-        XmlReaderSettings1.CloseInput = True
-        XmlReaderSettings1.IgnoreComments = True
+        ReaderSettings.CloseInput = True
+        ReaderSettings.IgnoreComments = True
 
         ' Create the reader
         Dim FirmwareInfo As XmlReader
@@ -671,7 +671,7 @@ GetInfo:
         Try
             ' Only a WebException is offered a retry. The GoTo repeats the request until the user
             ' chooses Cancel.
-            FirmwareInfo = XmlReader.Create(UpdateURL, XmlReaderSettings1)
+            FirmwareInfo = XmlReader.Create(UpdateURL, ReaderSettings)
         Catch ex As System.Net.WebException
             If MsgBox("Unable to open information file. Check that you have an active internet connection then retry.", MsgBoxStyle.RetryCancel + MsgBoxStyle.Critical, "Update Check") = MsgBoxResult.Cancel Then
                 GoTo EndCheckUpdate
