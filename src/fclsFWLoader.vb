@@ -554,17 +554,17 @@ DisconnectDevice:
     ''' </summary>
     Public Sub Step3Msg(ByVal Message As String, Optional ByVal Colour As Color = Nothing)
         ' Add a message to the list of messages
-        Dim Message1 As New ListViewItem
+        Dim MessageItem As New ListViewItem
 
-        Message1.Text = Message
+        MessageItem.Text = Message
 
         If Colour.Equals(Color.Empty) Then
             Colour = Color.Black
         End If
 
-        Message1.ForeColor = Colour
-        ListView1.Items.Add(Message1)
-        Message1.EnsureVisible()
+        MessageItem.ForeColor = Colour
+        ListView1.Items.Add(MessageItem)
+        MessageItem.EnsureVisible()
         ' The single column header is hidden. Resizing to content after each item keeps long
         ' messages from being cut off.
         ListView1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
@@ -585,11 +585,11 @@ DisconnectDevice:
         ' Fail Step 3 due to an error and display the error message on screen
         ' Enable the 'Back' and 'Next' 
 
-        Dim Message1 As New ListViewItem
-        Message1.Text = ErrorMessage
-        Message1.ForeColor = Color.Red
-        ListView1.Items.Add(Message1)
-        Message1.EnsureVisible()
+        Dim MessageItem As New ListViewItem
+        MessageItem.Text = ErrorMessage
+        MessageItem.ForeColor = Color.Red
+        ListView1.Items.Add(MessageItem)
+        MessageItem.EnsureVisible()
         ListView1.AutoResizeColumns(ColumnHeaderAutoResizeStyle.ColumnContent)
         lblStep3Errors.ForeColor = Color.Red
         lblStep3Errors.Text = ErrorMessage
